@@ -9,7 +9,7 @@ Public Class Form1
     Dim PerformanceTime As New Stopwatch 'Stopwatch to measure code execution time
     Dim m_dtFiles As DataTable
 
-    Dim m_sDBPassword As String = "<DB_PASSWORD>"
+    Dim m_sDBPassword As String = "DB_PASSWORD"
 
     Dim m_cSQLite_Local As clsSQLite_Local
 

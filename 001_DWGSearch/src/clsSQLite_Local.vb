@@ -11,7 +11,7 @@ Imports System.Data.SQLite
 ''' </summary>
 Public Class clsSQLite_Local
 
-    Inherits Base.clsSQLite
+    Inherits clsSQLite
     '
     Private m_dtFiles As DataTable
     ''' <summary>
