@@ -88,7 +88,9 @@ Public Class Form1
         End With
         dgvMain.Columns.Add(myLinkColumn)
 
-        Dim anotherStyle As New DataGridViewCellStyle
+        ' A copy of the grid's own style: Mono paints cells with this style's font and colours
+        ' and has no others to fall back on.
+        Dim anotherStyle As New DataGridViewCellStyle(dgvMain.DefaultCellStyle)
         ' Change the selection background to SkyBlue.
         anotherStyle.SelectionBackColor = Color.SkyBlue
         dgvMain.DefaultCellStyle = anotherStyle

@@ -67,8 +67,8 @@ Public Class clsSQLite_Local
             sFilePathCriteria.Trim.Length = 0 AndAlso sFileNameCriteria.Trim.Length = 0 Then
             'no search criteria; return everything
             GetEntities = GetAllRec()
-            ' The no-criteria result has different columns from a search: File_Path, File_Name,
-            ' Message and LastWriteTime, with no FileID. Callers must handle both shapes.
+            ' The no-criteria result has File_Path, File_Name, Message, LastWriteTime and FileID
+            ' instead of the matched values.
             Exit Function
         End If
 
@@ -176,8 +176,8 @@ Public Class clsSQLite_Local
         ' start with a space.
         sSQL = _
                 " SELECT DISTINCT " & _
-                " tbFiles.File_Path AS [File Path], " & _
-                " tbFiles.File_Name AS [File Name], " & _
+                " tbFiles.File_Path AS [File_Path], " & _
+                " tbFiles.File_Name AS [File_Name], " & _
                 IIf(sTextInModelSpaceCriteria.Trim.Length > 0, " tbTextItems.TextInModelSpace AS [Text in Model Space], ", "").ToString & _
                 IIf(sTextPaperSpaceCriteria.Trim.Length > 0, " tbTextItems.TextInPaperSpace as [Text in Paper Space], ", "").ToString & _
                 IIf(sTextInBlocksCriteria.Trim.Length > 0, " tbTextItems.TextInBlocks as [Text in Blocks], ", "").ToString & _
@@ -212,7 +212,8 @@ Public Class clsSQLite_Local
                 " tbFiles.File_Path AS [File_Path], " & _
                 " tbFiles.File_Name AS [File_Name], " & _
                 " tbFiles.Message, " & _
-                " tbFiles.LastWriteTime " & _
+                " tbFiles.LastWriteTime, " & _
+                " tbFiles.FileID " & _
                 " FROM  " & _
                 " tbFiles "
 
@@ -245,7 +246,7 @@ Public Class clsSQLite_Local
         sSQL = "DELETE FROM tbFiles WHERE tbFiles.FileID = " & sFileID & ";"
         ExecuteNonQuery(sSQL)
         '
-        sSQL = "DELETE FROM dtLayers WHERE dtLayers.FileID = " & sFileID & ";"
+        sSQL = "DELETE FROM tbLayers WHERE tbLayers.FileID = " & sFileID & ";"
         ExecuteNonQuery(sSQL)
     End Sub
 

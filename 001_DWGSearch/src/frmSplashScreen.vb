@@ -4,7 +4,7 @@
 Public Class frmSplashScreen
     Inherits Form
 
-    Private tmrClose As Threading.Timer
+    Private WithEvents tmrClose As New Timer With {.Interval = 2000}
 
     Public Sub New()
         Dim nameVersion As Reflection.AssemblyName = Me.GetType.Assembly.GetName
@@ -17,15 +17,16 @@ Public Class frmSplashScreen
         Controls.Add(New Label With {.Text = nameVersion.Name & Environment.NewLine & "Ver." & nameVersion.Version.Major & "." & nameVersion.Version.Minor, _
                                      .Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter, _
                                      .Font = New Font(Font.FontFamily, 16, FontStyle.Bold)})
+        tmrClose.Start()
     End Sub
 
     ''' <summary>
-    ''' The timer ticks on a pool thread and ends the dialog on the form's own thread. It sets
-    ''' DialogResult rather than calling Close, which a form disabled by another window's modal
-    ''' message box would ignore.
+    ''' Ends the dialog through DialogResult rather than Close, which a form that another window's
+    ''' modal message box has disabled would ignore.
     ''' </summary>
-    Private Sub frmSplashScreen_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        tmrClose = New Threading.Timer(Sub() BeginInvoke(New MethodInvoker(Sub() DialogResult = DialogResult.OK)), Nothing, 2000, Threading.Timeout.Infinite)
+    Private Sub tmrClose_Tick(sender As Object, e As EventArgs) Handles tmrClose.Tick
+        tmrClose.Stop()
+        DialogResult = DialogResult.OK
     End Sub
 
 End Class
