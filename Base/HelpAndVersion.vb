@@ -53,7 +53,11 @@ Public Class HelpAndVersion
         If m_vNewVersion Is Nothing Then
             MsgBox(sText)
         ElseIf MsgBox(sText & Environment.NewLine & "Version " & m_vNewVersion.ToString & " is available. Do you want to download it?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Process.Start(m_sAddress)
+            Try
+                Process.Start(m_sAddress)
+            Catch ex As Exception
+                MsgBox(m_sAddress & Environment.NewLine & ex.Message)
+            End Try
         End If
     End Sub
 

@@ -11,11 +11,15 @@ Public Class LogButton
     End Sub
 
     Private Sub btnLog_Click(sender As Object, e As EventArgs) Handles btnLog.Click
-        If File.Exists(clsLogToFile.LogFile) Then
-            Process.Start(clsLogToFile.LogFile)
-        Else
+        If Not File.Exists(clsLogToFile.LogFile) Then
             MsgBox("There is no log yet.")
+            Exit Sub
         End If
+        Try
+            Process.Start(clsLogToFile.LogFile)
+        Catch ex As Exception
+            MsgBox(clsLogToFile.LogFile & Environment.NewLine & ex.Message)
+        End Try
     End Sub
 
 End Class
