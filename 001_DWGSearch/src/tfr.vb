@@ -15,7 +15,7 @@ Public Class tfr
         FormBorderStyle = FormBorderStyle.FixedDialog
         MaximizeBox = False
         MinimizeBox = False
-        StartPosition = FormStartPosition.CenterParent
+        StartPosition = FormStartPosition.CenterScreen
         ClientSize = New Size(384, 147)
         t.CitesteProba()
         lblInfo.Text = "This copy of DWGSearch is not registered." & Environment.NewLine & _
