@@ -67,8 +67,7 @@ Public Class clsSQLite_Local
             sFilePathCriteria.Trim.Length = 0 AndAlso sFileNameCriteria.Trim.Length = 0 Then
             'no search criteria; return everything
             GetEntities = GetAllRec()
-            ' The no-criteria result has File_Path, File_Name, Message, LastWriteTime and FileID
-            ' instead of the matched values.
+            ' With no criteria the result is File_Path, File_Name, Message, LastWriteTime and FileID.
             Exit Function
         End If
 
