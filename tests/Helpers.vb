@@ -91,6 +91,7 @@ Friend Class Dialogs
     Public ReadOnly Seen As New List(Of String)
     Private ReadOnly m_sAnswers As Queue(Of String)
     Private ReadOnly m_oAnswered As New HashSet(Of Form)
+    Private ReadOnly m_oShown As New Dictionary(Of Form, Stopwatch)
     Private WithEvents tmrAnswer As New Timer With {.Interval = 50}
 
     Public Sub New(ByVal ParamArray sAnswers() As String)
@@ -100,7 +101,11 @@ Friend Class Dialogs
 
     Private Sub tmrAnswer_Tick(sender As Object, e As EventArgs) Handles tmrAnswer.Tick
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If Not frm.Visible OrElse Not m_oAnswered.Add(frm) Then Continue For
+            ' A window is answered once, after it has been up for a moment, as a user would.
+            If Not frm.Visible OrElse m_oAnswered.Contains(frm) Then Continue For
+            If Not m_oShown.ContainsKey(frm) Then m_oShown(frm) = Stopwatch.StartNew
+            If m_oShown(frm).ElapsedMilliseconds < 300 Then Continue For
+            m_oAnswered.Add(frm)
             If frm.GetType.Name = "MessageBoxForm" Then
                 ' Mono's message box keeps its text in this field and its answers as buttons.
                 Seen.Add(CStr(frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)))
@@ -109,8 +114,6 @@ Friend Class Dialogs
             ElseIf frm.Modal And Not frm.InvokeRequired Then
                 Seen.Add(frm.Text & ": " & String.Join(" ", frm.Controls.OfType(Of Label).Select(Function(l) l.Text)))
                 frm.Close()
-            Else
-                m_oAnswered.Remove(frm)
             End If
         Next
     End Sub

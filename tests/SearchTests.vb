@@ -33,6 +33,12 @@ Public Class SearchTests
         Ctl(Of TextBox)(frm, "txtDBPathAndFileName").Text = sDatabase
         Using dialogs
             frm.Show()
+            ' The splash screen closes itself on its own thread; one test's does not overlap the next.
+            Dim sw As Stopwatch = Stopwatch.StartNew
+            Do While Application.OpenForms.OfType(Of frmSplashScreen).Any And sw.ElapsedMilliseconds < 5000
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
         End Using
         Return frm
     End Function
