@@ -9,8 +9,9 @@ Public Class clsMainFormSettings
     End Function
 
     Public Sub LoadFormSettings(ByVal frm As Form)
-        If Not File.Exists(SettingsFile(frm)) Then Exit Sub
-        Dim xForm As XElement = XElement.Load(SettingsFile(frm))
+        Dim sFile As String = SettingsFile(frm)
+        If Not File.Exists(sFile) Then Exit Sub
+        Dim xForm As XElement = XElement.Load(sFile)
         frm.StartPosition = FormStartPosition.Manual
         frm.Bounds = New Rectangle(CInt(xForm.@Left), CInt(xForm.@Top), CInt(xForm.@Width), CInt(xForm.@Height))
         frm.WindowState = CType([Enum].Parse(GetType(FormWindowState), xForm.@WindowState), FormWindowState)
@@ -26,8 +27,9 @@ Public Class clsMainFormSettings
         Dim xForm As XElement = <Form Left=<%= rBounds.Left %> Top=<%= rBounds.Top %> Width=<%= rBounds.Width %> Height=<%= rBounds.Height %>
                                     WindowState=<%= If(frm.WindowState = FormWindowState.Minimized, FormWindowState.Normal, frm.WindowState).ToString %>/>
         AddTextBoxes(frm, xForm)
-        Directory.CreateDirectory(Path.GetDirectoryName(SettingsFile(frm)))
-        xForm.Save(SettingsFile(frm))
+        Dim sFile As String = SettingsFile(frm)
+        Directory.CreateDirectory(Path.GetDirectoryName(sFile))
+        xForm.Save(sFile)
     End Sub
 
     Private Sub AddTextBoxes(ByVal parent As Control, ByVal xForm As XElement)

@@ -3,7 +3,8 @@ Imports DWG_Indexer
 Public Class IndexerTests
 
     Private Function FileIDs(ByVal sDatabase As String, ByVal sTable As String, Optional ByVal sWhere As String = "") As String
-        Return String.Join(",", Column(Query(sDatabase, "SELECT * FROM " & sTable & " " & sWhere & " ORDER BY " & If(sTable = "tbFiles", "FileID", "ID")), If(sTable = "tbFiles", "FileID", "ID")))
+        Dim sKey As String = If(sTable = "tbFiles", "FileID", "ID")
+        Return String.Join(",", Column(Query(sDatabase, "SELECT * FROM " & sTable & " " & sWhere & " ORDER BY " & sKey), sKey))
     End Function
 
     <Fact>

@@ -108,11 +108,13 @@ Public Class clsObjectDBXLateBind
     ''' </summary>
     Public Function GetTextItems(ByVal dt As DataTable, ByVal iFileID As Integer) As Boolean
         Try
+            Dim oModelSpace As Object = m_oDBXDoc.ModelSpace
+            Dim oPaperSpace As Object = m_oDBXDoc.PaperSpace
             For Each oBlock As Object In m_oDBXDoc.Blocks
                 Dim sColumn As String = "TextInBlocks"
-                If oBlock Is m_oDBXDoc.ModelSpace Then
+                If oBlock Is oModelSpace Then
                     sColumn = "TextInModelSpace"
-                ElseIf oBlock Is m_oDBXDoc.PaperSpace Then
+                ElseIf oBlock Is oPaperSpace Then
                     sColumn = "TextInPaperSpace"
                 ElseIf oBlock.IsLayout Or oBlock.IsXRef Then
                     Continue For
