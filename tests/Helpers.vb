@@ -83,7 +83,7 @@ End Module
 ''' <summary>
 ''' Answers the programs' message boxes in turn with the given buttons (No, Cancel or OK when none
 ''' is left) and closes their other dialogs, keeping what each one said. A WinForms timer ticks
-''' inside the modal loop of the window it answers; the splash screen's own thread is left alone.
+''' inside the modal loop of the window it answers.
 ''' </summary>
 Friend Class Dialogs
     Implements IDisposable
@@ -100,6 +100,9 @@ Friend Class Dialogs
     End Sub
 
     Private Sub tmrAnswer_Tick(sender As Object, e As EventArgs) Handles tmrAnswer.Tick
+        ' Nothing is answered under DWGSearch's splash screen: while its thread runs, Mono's X11
+        ' driver may blink the caret of a closing window from that thread and crash.
+        If Application.OpenForms.OfType(Of DWG_Search.frmSplashScreen).Any Then Exit Sub
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
             ' A window is answered once, after it has been up for a moment, as a user would.
             If Not frm.Visible OrElse m_oAnswered.Contains(frm) Then Continue For
