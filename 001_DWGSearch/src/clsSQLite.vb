@@ -60,6 +60,7 @@ Public Class clsSQLite
         Try
             sqCon.Open()
             sqCon.ChangePassword(sNewPassword)
+            sqCon.Close()
             Return True
         Catch ex As SQLiteException
             sqCon.Close()

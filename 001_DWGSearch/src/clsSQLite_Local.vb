@@ -287,7 +287,7 @@ Public Class clsSQLite_Local
             sTextItems = "Total Text Items:                    " & iCount.ToString
         End If
         '
-        iCount = GetFilesCount("dtLayers")
+        iCount = GetFilesCount("tbLayers")
         If iCount < 0 Then
             MsgBox("Error executing query: " & "Layers")
         Else
@@ -645,8 +645,9 @@ Public Class clsSQLite_Local
         lReturn = ExecuteNonQuery(sSQL)
         sSQL = "DELETE FROM tbTextItems WHERE FileID = " & iFileID & " ;"
         lReturn = ExecuteNonQuery(sSQL)
-        sSQL = "DELETE FROM dtLayers WHERE FileID = " & iFileID & " ;"
+        sSQL = "DELETE FROM tbLayers WHERE FileID = " & iFileID & " ;"
         lReturn = ExecuteNonQuery(sSQL)
+        DeleteEntitiesData = True
 
     End Function
 
@@ -670,7 +671,7 @@ Public Class clsSQLite_Local
         lResult = DeleteAllTableRows("tbTextItems")
         If lResult < 1 Then
         End If
-        lResult = DeleteAllTableRows("dtLayers")
+        lResult = DeleteAllTableRows("tbLayers")
         If lResult < 1 Then
         End If
     End Sub
