@@ -68,6 +68,14 @@ Public Class IndexerTests
         Assert.Equal(sOthers, FileIDs(sDatabase, "tbTextItems", "WHERE TextInModelSpace <> 'PUMP 102'"))
         Assert.Equal(3, Query(sDatabase, "SELECT * FROM tbFiles").Rows.Count)
         Assert.Equal(2, Query(sDatabase, "SELECT * FROM tbLayers").Rows.Count)
+
+        ' An unchanged drawing whose indexing was cut off is read again in place of its old rows.
+        Call New DWG_Search.clsSQLite(ConnectionString(sDatabase)).ExecuteNonQuery("UPDATE tbFiles SET Message = 'Indexing not completed!' WHERE File_Name = 'a.dwg'")
+        Index(sDatabase, sFolder).Close()
+
+        Assert.Equal({"PUMP 102", "PUMP 202"}, Column(Query(sDatabase, "SELECT * FROM tbTextItems ORDER BY TextInModelSpace"), "TextInModelSpace"))
+        Assert.Equal(2, Query(sDatabase, "SELECT * FROM tbLayers").Rows.Count)
+        Assert.StartsWith("Indexed on: ", Query(sDatabase, "SELECT * FROM tbFiles WHERE File_Name = 'a.dwg'").Rows(0)("Message"))
     End Sub
 
     <Fact>

@@ -279,7 +279,7 @@ Public Class Form1
 
         m_PerformanceTime.Stop()
 
-        lblTimeSearch.Text = "Process completed in " & String.Format("{0:00}:{1:00}:{2:00}", m_PerformanceTime.Elapsed.TotalHours, m_PerformanceTime.Elapsed.Minutes, m_PerformanceTime.Elapsed.Seconds).ToString & " [h:min:sec]"
+        lblTimeSearch.Text = "Process completed in " & String.Format("{0:00}:{1:00}:{2:00}", Math.Floor(m_PerformanceTime.Elapsed.TotalHours), m_PerformanceTime.Elapsed.Minutes, m_PerformanceTime.Elapsed.Seconds).ToString & " [h:min:sec]"
         ''After completion reset the stop watch
         m_PerformanceTime.Reset()
 
@@ -294,7 +294,10 @@ Public Class Form1
         End If
 
 
+        ' The outcome (finished, cancelled or interrupted) stays in the status bar after the reset.
+        Dim sOutcome As String = ToolStripStatusLabel1.Text
         ResetInterface()
+        ToolStripStatusLabel1.Text = sOutcome
 
         m_cSQLite_Local.ReadTotals(lblTotalFiles.Text, lblTotalBlockDef.Text, lblTotalBlockRef.Text, lblTotalText.Text, lblLayers.Text)
         ' AutoCAD is closed after every run, and the next run starts it again through
@@ -383,6 +386,7 @@ Public Class Form1
                                 'check if the modified file has been completey indexed
                                 If Mid(dt.Rows(0)("Message").ToString, 1, 12) <> "Indexed on: " Then
                                     ToolStripStatusLabel1.Text = "Indexing file: " & fileexists & FI.Name
+                                    m_cSQLite_Local.DeleteEntitiesData(dt.Rows(0)("FileID"))
                                     ReadEntities(FI, fileexists, dt.Rows(0)("FileID"))
                                 End If
                                 'modified
