@@ -363,18 +363,18 @@ Public Class Form1
                         Exit Sub
 
                     End If
-                    Dim fileexists As String
+                    Dim sDirectoryName As String
                     ' The folder must end in "\" so that folder & name forms the full path. The
                     ' same form is used for the database lookup and the insert. A drive root such
                     ' as "C:\" already ends with the separator.
                     If FI.DirectoryName.EndsWith("\") = True Then
-                        fileexists = FI.DirectoryName
+                        sDirectoryName = FI.DirectoryName
                     Else
-                        fileexists = FI.DirectoryName & "\"
+                        sDirectoryName = FI.DirectoryName & "\"
                     End If
 
 
-                    Dim dt As DataTable = m_cSQLite_Local.FindFileInDB(fileexists, FI.Name)
+                    Dim dt As DataTable = m_cSQLite_Local.FindFileInDB(sDirectoryName, FI.Name)
 
                     Try
 
@@ -385,29 +385,29 @@ Public Class Form1
                             If CDate(dt.Rows(0)("LastWriteTime").ToString).ToString = FI.LastWriteTime.ToString Then
                                 'check if the modified file has been completey indexed
                                 If Mid(dt.Rows(0)("Message").ToString, 1, 12) <> "Indexed on: " Then
-                                    ToolStripStatusLabel1.Text = "Indexing file: " & fileexists & FI.Name
+                                    ToolStripStatusLabel1.Text = "Indexing file: " & sDirectoryName & FI.Name
                                     m_cSQLite_Local.DeleteEntitiesData(dt.Rows(0)("FileID"))
-                                    ReadEntities(FI, fileexists, dt.Rows(0)("FileID"))
+                                    ReadEntities(FI, sDirectoryName, dt.Rows(0)("FileID"))
                                 End If
                                 'modified
                             Else
-                                ToolStripStatusLabel1.Text = "Indexing file: " & fileexists & FI.Name
+                                ToolStripStatusLabel1.Text = "Indexing file: " & sDirectoryName & FI.Name
                                 ' Old entity rows are deleted first and the same FileID is reused,
                                 ' so the new read does not pile on top of the previous one.
                                 m_cSQLite_Local.DeleteEntitiesData(dt.Rows(0)("FileID"))
-                                ReadEntities(FI, fileexists, dt.Rows(0)("FileID"))
+                                ReadEntities(FI, sDirectoryName, dt.Rows(0)("FileID"))
                             End If
                         ElseIf dt.Rows.Count > 1 Then
                             ' Two rows for one folder and name are treated as an error. The catch
                             ' below reports it, skips this drawing and carries on with the next
                             ' one.
-                            Throw New Exception("File: " & fileexists & FI.FullName & " is listed more than once.")
+                            Throw New Exception("File: " & sDirectoryName & FI.FullName & " is listed more than once.")
                         Else
-                            ToolStripStatusLabel1.Text = "Indexing file: " & fileexists & FI.Name
+                            ToolStripStatusLabel1.Text = "Indexing file: " & sDirectoryName & FI.Name
                             Application.DoEvents()
                             ' FileID 0 tells ReadEntities that the drawing has no row yet and must
                             ' be inserted.
-                            ReadEntities(FI, fileexists, 0)
+                            ReadEntities(FI, sDirectoryName, 0)
                         End If
                     Catch ex As Exception
                         FormatErrorText(ex, "")
@@ -446,8 +446,8 @@ Public Class Form1
         ' Now is formatted and parsed back with en-US, which drops the fractions of a second. For
         ' example, 14:03:27.842 becomes 14:03:27.
         Dim sTime As String = Convert.ToDateTime(Date.Now.ToString).ToString("MM-dd-yyyy HH:mm:ss")
-        Dim providrz As IFormatProvider = New System.Globalization.CultureInfo("en-US", True)
-        Dim CurrentDate As DateTime = DateTime.ParseExact(sTime, "MM-dd-yyyy HH:mm:ss", providrz)
+        Dim provider As IFormatProvider = New System.Globalization.CultureInfo("en-US", True)
+        Dim CurrentDate As DateTime = DateTime.ParseExact(sTime, "MM-dd-yyyy HH:mm:ss", provider)
 
         Try
 
