@@ -517,7 +517,7 @@ Public Class Form1
     ''' </summary>
     Private Sub ResetInterface()
         ToolStripStatusLabel1.Text = "Ready !"
-        ToolStripStatusLabel1.ForeColor = Color.FromName(Control.DefaultForeColor.Name)
+        ToolStripStatusLabel1.ForeColor = Control.DefaultForeColor
         ToolStripStatusLabel1.BackColor = Color.FromKnownColor(KnownColor.Control)
         Me.Cursor = Cursors.Default
         Application.DoEvents()

@@ -403,11 +403,9 @@ Public Class clsSQLite_Local
     ''' </summary>
     Public Function InsertBlockDefinitionsData(ByRef dtBlockDefinitionsThisFile As System.Data.DataTable, ByVal lFileID As Long) As Boolean
         Dim sSQL As String
-        Dim iInserted As Integer = 0
         Dim clsCmd As SQLiteCommand = New SQLiteCommand
         Dim clsTransaction As SQLiteTransaction
         Dim clsConnection As SQLiteConnection
-        Dim clsAdapter As SQLiteDataAdapter = New SQLiteDataAdapter
 
         '  prepare.
         '  assume true.
@@ -428,7 +426,6 @@ Public Class clsSQLite_Local
         Try
             For Each oRow As DataRow In dtBlockDefinitionsThisFile.Rows
 
-                iInserted += 1
                 '
                 sSQL = _
                  " INSERT INTO " & _
@@ -474,11 +471,9 @@ Public Class clsSQLite_Local
     ''' </summary>
     Public Function InsertBlockReferencesData(ByRef dtBlockReferencesThisFile As System.Data.DataTable, ByVal lFileID As Long) As Boolean
         Dim sSQL As String
-        Dim iInserted As Integer = 0
         Dim clsCmd As SQLiteCommand = New SQLiteCommand
         Dim clsTransaction As SQLiteTransaction
         Dim clsConnection As SQLiteConnection
-        Dim clsAdapter As SQLiteDataAdapter = New SQLiteDataAdapter
 
         '  prepare.
         '  assume true.
@@ -497,7 +492,6 @@ Public Class clsSQLite_Local
         Try
             For Each oRow As DataRow In dtBlockReferencesThisFile.Rows
 
-                iInserted += 1
                 '
                 sSQL = _
                  " INSERT INTO " & _
@@ -541,11 +535,9 @@ Public Class clsSQLite_Local
     ''' </summary>
     Public Function InsertTextData(ByRef dtTextThisFile As System.Data.DataTable, ByVal lFileID As Long) As Boolean
         Dim sSQL As String
-        Dim iInserted As Integer = 0
         Dim clsCmd As SQLiteCommand = New SQLiteCommand
         Dim clsTransaction As SQLiteTransaction
         Dim clsConnection As SQLiteConnection
-        Dim clsAdapter As SQLiteDataAdapter = New SQLiteDataAdapter
 
         '  prepare.
         '  assume true.
@@ -564,7 +556,6 @@ Public Class clsSQLite_Local
         Try
             For Each oRow As DataRow In dtTextThisFile.Rows
 
-                iInserted += 1
                 '
                 sSQL = _
                  " INSERT INTO " & _

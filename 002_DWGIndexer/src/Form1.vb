@@ -124,7 +124,7 @@ Public Class Form1
     End Sub
     Private Sub ResetInterface()
         ToolStripStatusLabel1.Text = "Ready !"
-        ToolStripStatusLabel1.ForeColor = Color.FromName(DefaultForeColor.Name)
+        ToolStripStatusLabel1.ForeColor = DefaultForeColor
         ToolStripStatusLabel1.BackColor = Color.FromKnownColor(KnownColor.Control)
         Me.Cursor = Cursors.Default
         Application.DoEvents()
@@ -279,7 +279,7 @@ Public Class Form1
 
         m_PerformanceTime.Stop()
 
-        lblTimeSearch.Text = "Process completed in " & String.Format("{0:00}:{1:00}:{2:00}", Math.Floor(m_PerformanceTime.Elapsed.TotalHours), m_PerformanceTime.Elapsed.Minutes, m_PerformanceTime.Elapsed.Seconds).ToString & " [h:min:sec]"
+        lblTimeSearch.Text = "Process completed in " & String.Format("{0:00}:{1:00}:{2:00}", Math.Floor(m_PerformanceTime.Elapsed.TotalHours), m_PerformanceTime.Elapsed.Minutes, m_PerformanceTime.Elapsed.Seconds) & " [h:min:sec]"
         ''After completion reset the stop watch
         m_PerformanceTime.Reset()
 
@@ -338,16 +338,12 @@ Public Class Form1
         Dim thisFile As clsFileInfoEx = Nothing
         Dim FI As FileInfo
 
-
-        Dim sLastPatchLevel As String = ""
-
         If Not oFiles Is Nothing Then
             For Each strFile As String In oFiles
                 Try
                     thisFile = New clsFileInfoEx(strFile)
                     FI = thisFile.FileInfo
 
-                    Dim i As Integer = 0
                     'change the size of the array
                     ReDim Preserve FoundFiles(UBound(FoundFiles) + 1)
                     ReDim Preserve FoundFiles(UBound(FoundFiles)).BlockDefProp(0)
@@ -358,7 +354,7 @@ Public Class Form1
                     Application.DoEvents()
                     If btnExit.Text = "Exit" Then    'the user pressed cancel
                         ToolStripStatusLabel1.Text = "User interrupted"
-                        ToolStripStatusLabel1.ForeColor = ColorTranslator.FromOle(255)
+                        ToolStripStatusLabel1.ForeColor = Color.Red
 
                         Exit Sub
 
@@ -437,10 +433,6 @@ Public Class Form1
     ''' </summary>
     Private Sub ReadEntities(ByVal clsInfo As FileInfo, ByVal sDirectoryName As String, ByVal iFileID As Integer)
         Application.DoEvents()
-
-        Dim blnBlockDefinitions As Boolean = False
-        Dim blnBlockReferences As Boolean = False
-        Dim blnTextItems As Boolean = False
 
         Dim strFileName As String = sDirectoryName & clsInfo.Name
         ' Now is formatted and parsed back with en-US, which drops the fractions of a second. For
