@@ -140,9 +140,6 @@ Public Class clsSQLite_Local
                 sJoin = " ((( tbFiles INNER JOIN tbBlock_Definitions ON tbFiles.FileID = tbBlock_Definitions.FileID ) " & _
                          " INNER JOIN tbBlock_References ON tbFiles.FileID = tbBlock_References.FileID ) " & _
                          " INNER JOIN tbLayers ON tbFiles.FileID = tbLayers.FileID ) "
-                sJoin = " ((( tbFiles INNER JOIN tbBlock_Definitions ON tbFiles.FileID = tbBlock_Definitions.FileID ) " & _
-                         " INNER JOIN tbBlock_References ON tbFiles.FileID = tbBlock_References.FileID ) " & _
-                         " INNER JOIN tbLayers ON tbFiles.FileID = tbLayers.FileID ) "
             End If
 
         ElseIf bTextSpecified And sBlockDefinitionsCriteria.Trim.Length > 0 And sBlockReferencesCriteria.Trim.Length > 0 Then

@@ -175,7 +175,7 @@ Public Class Form1
     Private Sub btnStartIndexing_Click(sender As Object, e As EventArgs) Handles btnStartIndexing.Click
 
         If Len(txtDBPathAndFileName.Text) = 0 Then
-            '1. Check if database location is specified
+            'Check if database location is specified
             MsgBox("Database file not found." & Environment.NewLine & "Please select the location of the database extracted from the setup package!")
             btnSelectDB_Click(Nothing, Nothing)
         ElseIf Not System.IO.File.Exists(txtDBPathAndFileName.Text) Then
@@ -200,7 +200,7 @@ Public Class Form1
         objGrowl.ShowMessageBox(Growl_Notification.typeOfNotification_enum.Warning, "The program may appear unresponsive when indexing large files." & ControlChars.CrLf & "Please be patient" & ControlChars.CrLf & "Should you decide to stop the indexing, click on Cancel button.", Nothing, False, Nothing, "")
 
         If Len(txtWorkingDirectory.Text) = 0 Or Not System.IO.Directory.Exists(txtWorkingDirectory.Text) Then
-            '3. Check if working folder location is specified
+            'Check if working folder location is specified
             txtWorkingDirectory.Focus()
             MsgBox("Please select a folder!")
             Exit Sub
