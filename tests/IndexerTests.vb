@@ -84,18 +84,19 @@ Public Class IndexerTests
         Drawing(sFolder, "a.dwg", "LAYER WALLS", "BLOCK DOOR", "END", "INSERT DOOR", "TEXT PUMP 101")
         Dim sDatabase As String = NewDatabase()
         Index(sDatabase, sFolder).Close()
-        Dim sBefore() As String = {"tbFiles", "tbBlock_Definitions", "tbBlock_References", "tbTextItems", "tbLayers"}.Select(Function(s) FileIDs(sDatabase, s)).ToArray
+        Dim sTables() As String = {"tbFiles", "tbBlock_Definitions", "tbBlock_References", "tbTextItems", "tbLayers"}
+        Dim sBefore() As String = sTables.Select(Function(s) FileIDs(sDatabase, s)).ToArray
 
         Dim dialogs As New Dialogs("Cancel")
         Index(sDatabase, sFolder, bAllFiles:=True, dialogs:=dialogs).Close()
 
         Assert.Single(dialogs.Seen)
         Assert.StartsWith("The existing database data will be deleted!", dialogs.Seen(0))
-        Assert.Equal(sBefore, {"tbFiles", "tbBlock_Definitions", "tbBlock_References", "tbTextItems", "tbLayers"}.Select(Function(s) FileIDs(sDatabase, s)))
+        Assert.Equal(sBefore, sTables.Select(Function(s) FileIDs(sDatabase, s)))
 
         Index(sDatabase, sFolder, bAllFiles:=True, dialogs:=New Dialogs("OK")).Close()
 
-        Assert.Equal({"2", "2", "2", "2", "2"}, {"tbFiles", "tbBlock_Definitions", "tbBlock_References", "tbTextItems", "tbLayers"}.Select(Function(s) FileIDs(sDatabase, s)))
+        Assert.Equal({"2", "2", "2", "2", "2"}, sTables.Select(Function(s) FileIDs(sDatabase, s)))
     End Sub
 
     <Fact>
